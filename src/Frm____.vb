@@ -21,10 +21,10 @@ Public Class Frm売掛請求
     '------------------------------------------------------------------------------------------------------------
     Private Sub mFrmH0910MTA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
-        If e.KeyCode = Keys.F1 Or e.KeyCode = Keys.F5 Or e.KeyCode = Keys.F6 Or e.KeyCode = Keys.F7 Then
+        If e.KeyCode = Keys.F1 Or e.KeyCode = Keys.F5 Or e.KeyCode = Keys.F6 Or e.KeyCode = Keys.F7 Or e.KeyCode = Keys.F8 Then
             ' Keys.F1 is 112, so subtracting 111 gives the function number used by the Select in
-            ' CntFP_cntFkey_Down. For example, F5 (116) gives 5, which is preview. Only F1, F5, F6
-            ' and F7 are forwarded from the keyboard.
+            ' CntFP_cntFkey_Down. For example, F5 (116) gives 5, which is preview. F1 and F5 to F8
+            ' are forwarded from the keyboard.
             CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
         End If
 
@@ -182,7 +182,7 @@ Public Class Frm売掛請求
     '------------------------------------------------------------------------------------------------------------
     '   Form_Shown
     '------------------------------------------------------------------------------------------------------------
-    Private Sub Frm売掛繰越_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub Frm売掛繰越_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         With gFrmプリント範囲
 

@@ -141,7 +141,9 @@ Module ModH0910MTA_Main
     '------------------------------------------------------------------------------------------------------------
     Public Sub Main()
         Application.EnableVisualStyles()
-        Application.Run(New mFrmH0910MTA)
+        ' ホスト画面は Shown の中で自分を閉じる。Mono の Application.Run はそれでは終わらない為、ShowDialog で開く
+        Dim frm As New mFrmH0910MTA
+        frm.ShowDialog()
     End Sub
 
     ''' <summary>店舗名称の取得（無ければ ""）</summary>

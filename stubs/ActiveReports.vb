@@ -22,6 +22,17 @@ Namespace GrapeCity.ActiveReports
             End Get
         End Property
 
+        ''' <summary>文字の描画（intAlign：0 左 1 中央 2 右寄せ、幅 intW の中に）</summary>
+        Protected Shared Sub subText(ByVal g As Graphics, ByVal strText As String, ByVal fnt As Font,
+                                     ByVal intX As Integer, ByVal intY As Integer, ByVal intW As Integer, Optional ByVal intAlign As Integer = 0)
+            Using fmt As New StringFormat()
+                fmt.Alignment = CType(intAlign, StringAlignment)
+                fmt.Trimming = StringTrimming.Character
+                fmt.FormatFlags = StringFormatFlags.NoWrap
+                g.DrawString(strText, fnt, Brushes.Black, New RectangleF(intX, intY, intW, fnt.GetHeight(g) + 2), fmt)
+            End Using
+        End Sub
+
         ''' <summary>全ページを描画する</summary>
         Public Sub Run()
             Dim intPage As Integer = 0
@@ -68,7 +79,10 @@ Namespace GrapeCity.ActiveReports
                 doc.PrintController = New StandardPrintController()
                 AddHandler doc.PrintPage,
                     Sub(s, e)
-                        e.Graphics.DrawImage(Document(intPage), e.PageBounds)
+                        ' 横向きでも縦の大きさを返す環境があるので、向きに合わせて描く
+                        Dim intL As Integer = Math.Max(e.PageBounds.Width, e.PageBounds.Height)
+                        Dim intS As Integer = Math.Min(e.PageBounds.Width, e.PageBounds.Height)
+                        e.Graphics.DrawImage(Document(intPage), If(Landscape, New Rectangle(0, 0, intL, intS), New Rectangle(0, 0, intS, intL)))
                         intPage += 1
                         e.HasMorePages = intPage < Document.Count
                     End Sub
