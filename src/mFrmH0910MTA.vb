@@ -737,7 +737,8 @@ Public Class mFrmH0910MTA
         End With
 
         If System.IO.File.Exists(mstrXml画面定義_File) = True Then
-            ' A file that cannot be read as XmlData shows message 90 and closes this form.
+            ' A file that cannot be read as XmlData shows message 90 and ends the program, as the other
+            ' start failures do.
             Dim sr As New System.IO.StreamReader(mstrXml画面定義_File, Shift_JIS)
             Try
                 mXml画面定義 = CType(serializer.Deserialize(sr), XmlData)
@@ -753,7 +754,7 @@ Public Class mFrmH0910MTA
                 End With
 
                 sr.Close()
-                Me.Close()
+                End
             End Try
         Else
             ' No file: write the built-in defaults, then parse them exactly as a loaded file would

@@ -13,6 +13,8 @@ Public Class Program
     Public Shared SaveTitle As String
     Public Shared TypeNumber As String = ""
     Public Shared PreviewPages As Integer
+    ''' <summary>Called with any other form that opens over the range form or the result list.</summary>
+    Public Shared OnForm As Action(Of Form)
 
     ''' <summary>Loads the database with the schema, the test data and the given extra SQL.</summary>
     Public Shared Sub Db(ParamArray strSQL() As String)
@@ -31,6 +33,8 @@ Public Class Program
         Dim err As Exception = Nothing
         Messages.Clear()
         PreviewPages = 0
+        SaveAs = Nothing
+        OnForm = Nothing
         Dim th As New Thread(
             Sub()
                 Try
@@ -59,6 +63,18 @@ Public Class Program
         If Not th.Join(120000) Then Throw New TimeoutException("the program did not end")
         If err IsNot Nothing Then Throw New Exception(err.ToString(), err)
     End Sub
+
+    ''' <summary>Types a value into a field and leaves it, as the user does.</summary>
+    Public Shared Sub Enter(ByVal txt As TextBox, ByVal strValue As String)
+        txt.Focus()
+        txt.Text = strValue
+        gFrmプリント範囲.SelectNextControl(txt, True, True, True, True)
+    End Sub
+
+    ''' <summary>Reads a settings row into the database (name master, company 1).</summary>
+    Public Shared Function Sname(ByVal intMain As Integer, ByVal lngSub As Long, ByVal decValue As Decimal) As String
+        Return String.Format("insert into SNAME (KAISYA, MAIN, SUB, VALUE1) values (1, {0}, {1}, {2})", intMain, lngSub, decValue)
+    End Function
 
     ''' <summary>Clicks function key n on the range form's key panel.</summary>
     Public Shared Sub Key(ByVal n As Integer)
@@ -118,6 +134,9 @@ Public Class Program
             ElseIf strType.Contains("FileDialog") Then
                 SaveTitle = f.Text
                 subFileDialog(f)
+            ElseIf OnForm IsNot Nothing AndAlso Not (TypeOf f Is mFrmH0910MTA OrElse TypeOf f Is Frmプリント範囲 OrElse
+                                                     TypeOf f Is Frm売掛請求 OrElse TypeOf f Is mFrmRptPrint) AndAlso f.Visible Then
+                OnForm(f)
             End If
         Next
     End Sub
