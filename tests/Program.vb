@@ -15,6 +15,7 @@ Public Class Program
     Public Shared PreviewPages As Integer
     ''' <summary>Called with any other form that opens over the range form or the result list.</summary>
     Public Shared OnForm As Action(Of Form)
+    Private Shared ResultAction As Action
 
     ''' <summary>Loads the database with the schema, the test data and the given extra SQL.</summary>
     Public Shared Sub Db(ParamArray strSQL() As String)
@@ -35,6 +36,7 @@ Public Class Program
         PreviewPages = 0
         SaveAs = Nothing
         OnForm = Nothing
+        ResultAction = Nothing
         Dim th As New Thread(
             Sub()
                 Try
@@ -42,6 +44,17 @@ Public Class Program
                     Dim tmr As New System.Windows.Forms.Timer With {.Interval = 150}
                     AddHandler tmr.Tick, AddressOf subAnswer
                     tmr.Start()
+                    ' the result list: the test's action, then F1 戻る
+                    AddHandler gFrm売掛繰越.Load,
+                        Sub() gFrm売掛繰越.BeginInvoke(New MethodInvoker(
+                            Sub()
+                                Try
+                                    If ResultAction IsNot Nothing Then ResultAction()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                                gFrm売掛繰越.CntFP.cntFkey_Down_Chk(1)
+                            End Sub))
                     AddHandler gFrmプリント範囲.Shown,
                         Sub() gFrmプリント範囲.BeginInvoke(New MethodInvoker(
                             Sub()
@@ -81,14 +94,9 @@ Public Class Program
         gFrmプリント範囲.CntFP.cntFkey_Down_Chk(n)
     End Sub
 
-    ''' <summary>Runs act on the result list each time it opens, then clicks its F1 戻る.</summary>
+    ''' <summary>Runs act on the result list each time it opens (before F1 戻る closes it).</summary>
     Public Shared Sub OnResult(ByVal act As Action)
-        AddHandler gFrm売掛繰越.Load,
-            Sub() gFrm売掛繰越.BeginInvoke(New MethodInvoker(
-                Sub()
-                    act()
-                    gFrm売掛繰越.CntFP.cntFkey_Down_Chk(1)
-                End Sub))
+        ResultAction = act
     End Sub
 
     Private Shared Sub subReset()
