@@ -44,6 +44,8 @@ Public Class mFrmRptPrint
             MsgBox(ex.Message)
         End Try
         Me.Close()
+        ' 持ち主を外す（Mono では破棄されないまま Finalize されると持ち主の画面を触って落ちる）
+        Me.Owner = Nothing
     End Sub
 
 End Class

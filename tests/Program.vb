@@ -13,9 +13,13 @@ Public Class Program
     Public Shared SaveTitle As String
     Public Shared TypeNumber As String = ""
     Public Shared PreviewPages As Integer
+    Public Shared ReadOnly Reports As New List(Of String)
+    Public Shared PassWordCount As Integer
     ''' <summary>Called with any other form that opens over the range form or the result list.</summary>
     Public Shared OnForm As Action(Of Form)
     Private Shared ResultAction As Action
+    ' reports and forms already answered
+    Private Shared ReadOnly mSeen As New HashSet(Of Object)
 
     ''' <summary>Loads the database with the schema, the test data and the given extra SQL.</summary>
     Public Shared Sub Db(ParamArray strSQL() As String)
@@ -33,10 +37,13 @@ Public Class Program
     Public Shared Sub Run(ByVal act As Action, Optional ByVal blnExit As Boolean = True)
         Dim err As Exception = Nothing
         Messages.Clear()
+        Reports.Clear()
+        PassWordCount = 0
         PreviewPages = 0
         SaveAs = Nothing
         OnForm = Nothing
         ResultAction = Nothing
+        mSeen.Clear()
         Dim th As New Thread(
             Sub()
                 Try
@@ -67,6 +74,12 @@ Public Class Program
                             End Sub))
                     ModH0910MTA_Main.Main()
                     tmr.Stop()
+                    ' forms are disposed here, on their own thread, not by the finalizer
+                    For Each f As Form In mForms
+                        f.Owner = Nothing
+                        f.Dispose()
+                    Next
+                    mForms.Clear()
                 Catch ex As Exception
                     If err Is Nothing Then err = ex
                 End Try
@@ -89,6 +102,11 @@ Public Class Program
         Return String.Format("insert into SNAME (KAISYA, MAIN, SUB, VALUE1) values (1, {0}, {1}, {2})", intMain, lngSub, decValue)
     End Function
 
+    ''' <summary>Marks a form as answered, so OnForm is not called for it again.</summary>
+    Public Shared Sub Seen(ByVal f As Form)
+        mSeen.Add(f)
+    End Sub
+
     ''' <summary>Clicks function key n on the range form's key panel.</summary>
     Public Shared Sub Key(ByVal n As Integer)
         gFrmプリント範囲.CntFP.cntFkey_Down_Chk(n)
@@ -99,7 +117,12 @@ Public Class Program
         ResultAction = act
     End Sub
 
+    Private Shared ReadOnly mForms As New HashSet(Of Form)
+
     Private Shared Sub subReset()
+        For Each f As Form In {gobjPassWord, gFrmMs_Get, gFrm買掛売掛明細, gFrmプリント範囲, gFrm売掛繰越}
+            If f IsNot Nothing Then mForms.Add(f)
+        Next
         gobjCommDB = New mclsCommDB
         mcnnMate = New Oracle.DataAccess.Client.OracleConnection
         gobjTenpo = New clsTENPO
@@ -115,6 +138,9 @@ Public Class Program
         gFrm買掛売掛明細 = New Frm買掛売掛明細
         gFrmプリント範囲 = New Frmプリント範囲
         gFrm売掛繰越 = New Frm売掛請求
+        For Each f As Form In {gobjPassWord, gFrmMs_Get, gFrm買掛売掛明細, gFrmプリント範囲, gFrm売掛繰越}
+            mForms.Add(f)
+        Next
         gdtbMain = New DataTable
         gdtbMainBack = New DataTable
         gdtbTotal = New DataTable
@@ -127,23 +153,27 @@ Public Class Program
     ' 開いているダイアログに答える
     Private Shared Sub subAnswer(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.GetType().Name.EndsWith("Form") Then mForms.Add(f)
 
             Dim strType As String = f.GetType().Name
             If strType = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf TypeOf f Is FrmPassWord Then
+            ElseIf TypeOf f Is mFrmRptPrint Then
+                If mSeen.Add(CType(f, mFrmRptPrint).Report) Then Reports.Add(CType(f, mFrmRptPrint).Report.GetType().Name)
+            ElseIf TypeOf f Is FrmPassWord AndAlso f.Visible Then
+                PassWordCount += 1
                 Dim frm As FrmPassWord = CType(f, FrmPassWord)
                 frm.txtPassWord.Text = TypeNumber
                 frm.AcceptButton.PerformClick()
             ElseIf f.Text = "プレビュー" Then
                 PreviewPages = f.Controls(0).Controls.Count
                 f.Close()
-            ElseIf strType.Contains("FileDialog") Then
+            ElseIf strType = "DialogForm" Then
                 SaveTitle = f.Text
                 subFileDialog(f)
             ElseIf OnForm IsNot Nothing AndAlso Not (TypeOf f Is mFrmH0910MTA OrElse TypeOf f Is Frmプリント範囲 OrElse
-                                                     TypeOf f Is Frm売掛請求 OrElse TypeOf f Is mFrmRptPrint) AndAlso f.Visible Then
+                                                     TypeOf f Is Frm売掛請求 OrElse TypeOf f Is mFrmRptPrint) AndAlso f.Visible AndAlso Not mSeen.Contains(f) Then
                 OnForm(f)
             End If
         Next

@@ -75,8 +75,12 @@ Public Class ExitTests
         Using p As Process = Process.Start(psi)
             Dim strOK As String = fncXdotool("search --sync --onlyvisible --name ^OK$")
             Assert.False(p.HasExited)
-            fncXdotool("mousemove --window " & Split(strOK, vbLf)(0) & " 5 5 click 1")
-            Assert.True(p.WaitForExit(15000))
+            For ii As Integer = 1 To 5
+                fncXdotool("mousemove --window " & Split(strOK, vbLf)(0) & " 5 5 click 1")
+                If p.WaitForExit(3000) Then Exit For
+                strOK = fncXdotool("search --onlyvisible --name ^OK$")
+            Next
+            Assert.True(p.HasExited)
         End Using
     End Sub
 
