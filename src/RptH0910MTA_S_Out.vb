@@ -135,10 +135,10 @@ Public Class RptH0910MTA_S_Out
         subText(g, row("MEMO").ToString(), mfnt, mintX(8), intY, mintW(8))
     End Sub
 
-    ''' <summary>請求元：店舗選択なら請求元（レジ）の店舗、それ以外は振込先店舗</summary>
+    ''' <summary>請求元：請求元選択が店舗なら請求元（レジ）の店舗、それ以外（システム・非表示）は振込先店舗</summary>
     Private Function fnc請求元店舗() As String
         With gFrmプリント範囲
-            If .chk3_1.Checked Then
+            If .gbox_chk_3.Visible AndAlso .chk3_1.Checked Then
                 Return gFnc店舗名称取得(CInt(Val(.txtレジFrom.Text)))
             End If
             Return gFnc店舗名称取得(CInt(Val(.txt店舗１From.Text)))

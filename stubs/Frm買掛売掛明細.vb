@@ -254,6 +254,7 @@ Namespace cls画面
             Text = "パスワード"
             ClientSize = New Size(320, 110)
             FormBorderStyle = FormBorderStyle.FixedDialog
+            BackColor = Color.LightSteelBlue
             StartPosition = FormStartPosition.CenterScreen
             Controls.AddRange(New Control() {lblTitle, txtPassWord, btnOK, btnCancel})
             AcceptButton = btnOK
