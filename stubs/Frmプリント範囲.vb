@@ -549,13 +549,8 @@ Namespace cls画面
         End Sub
 
         Private Function fncTenpo_Table() As DataTable
-            Dim cmd As New OracleCommand("select CD, NM from TENPO where KAISYA = :KAISYA order by CD", mcnnMate)
-            cmd.Parameters.Add("KAISYA", OracleDbType.Int32).Value = gobjCommDB.Xml初期設定.Xml会社
-            Dim dtb As New DataTable()
-            Dim dr As OracleDataReader = cmd.ExecuteReader()
-            dtb.Load(dr.Reader)
-            dr.Close()
-            Return dtb
+            Return cls共通処理.clsMaster.fncTable(mcnnMate, "select CD, NM from TENPO where KAISYA = :KAISYA order by CD",
+                                               "KAISYA", CLng(gobjCommDB.Xml初期設定.Xml会社))
         End Function
 
         Private Shared Function fncTable_Nm_Get(ByVal dtb As DataTable, ByVal lngCd As Long) As String
@@ -567,11 +562,10 @@ Namespace cls画面
         End Function
 
         Private Function fncKyaku_Nm_Get(ByVal lngCd As Long) As String
-            Dim cmd As New OracleCommand("select NM from KMF where KAISYA = :KAISYA and CD = :CD", mcnnMate)
-            cmd.Parameters.Add("KAISYA", OracleDbType.Int32).Value = gobjCommDB.Xml初期設定.Xml会社
-            cmd.Parameters.Add("CD", OracleDbType.Int64).Value = lngCd
-            Dim objNm As Object = cmd.ExecuteScalar()
-            Return If(objNm Is Nothing OrElse IsDBNull(objNm), "", CStr(objNm))
+            Dim objKMF As New cls共通処理.clsKMF With {.mcnnMate = mcnnMate, .mobjcommDB = gobjCommDB,
+                                                      .mintKaisya = gobjCommDB.Xml初期設定.Xml会社, .mlngCd = lngCd}
+            objKMF.fncKmf_Check()
+            Return objKMF.mstrKmf_Name
         End Function
 
         ''' <summary>店舗名称（店舗項目を使わない定義では ""）</summary>
@@ -605,19 +599,29 @@ Namespace cls画面
         Private Sub subTxt_Leave(ByVal sender As Object, ByVal e As EventArgs)
             Dim txt As NnsTextBox.NnsTextBox = CType(sender, NnsTextBox.NnsTextBox)
             Dim intI As Integer = CInt(txt.Tag)
-            ' 日付項目は日付、その他は範囲内の数値であること
-            If gudt項目Data(intI).mintNoteFlag = 2 Then
-                mblnERR_On = Not IsDate(If(intI = 2, txt.Text & "/01", txt.Text))
-            Else
-                mblnERR_On = Not IsNumeric(txt.Text) OrElse txt.NnsErrValue
-            End If
-            If mblnERR_On Then
+            If fncItem_Err(txt) Then
                 CntFP.mcntFPstrMsg = Trim(mlbl(intI).Text) & " " & gudt項目Data(intI).mstrMemo1
                 CntFP.cntsubFP_Disp(5)
             End If
+            ' 表示中の項目に１つでも誤りがあれば mblnERR_On
+            mblnERR_On = False
+            For ii As Integer = 1 To C_項目MAX
+                For Each txtItem As NnsTextBox.NnsTextBox In {mtxtFrom(ii), mtxtTo(ii)}
+                    If txtItem.Visible AndAlso fncItem_Err(txtItem) Then mblnERR_On = True
+                Next
+            Next
             subName_Disp(intI)
             RaiseEvent Frmプリント範囲_Lost(intI)
         End Sub
+
+        ''' <summary>日付項目は日付、その他は範囲内の数値であること</summary>
+        Private Function fncItem_Err(ByVal txt As NnsTextBox.NnsTextBox) As Boolean
+            Dim intI As Integer = CInt(txt.Tag)
+            If gudt項目Data(intI).mintNoteFlag = 2 Then
+                Return Not IsDate(If(intI = 2, txt.Text & "/01", txt.Text))
+            End If
+            Return Not IsNumeric(txt.Text) OrElse txt.NnsErrValue
+        End Function
 
         Private Sub subCbo_Changed(ByVal sender As Object, ByVal e As EventArgs)
             Dim cbo As ComboBox = CType(sender, ComboBox)

@@ -10,9 +10,13 @@ Namespace cls共通処理
         Public mcnnMate As OracleConnection
         Public mobjcommDB As clsCommDB.mclsCommDB
 
-        ''' <summary>１行目を DataTable で返す（パラメータは名前・値の組）</summary>
+        ''' <summary>問合せ結果を DataTable で返す（パラメータは名前・値の組）</summary>
         Protected Function fncSelect(ByVal strSQL As String, ByVal ParamArray objPara() As Object) As DataTable
-            Dim cmd As New OracleCommand(strSQL, mcnnMate)
+            Return fncTable(mcnnMate, strSQL, objPara)
+        End Function
+
+        Friend Shared Function fncTable(ByVal cnn As OracleConnection, ByVal strSQL As String, ByVal ParamArray objPara() As Object) As DataTable
+            Dim cmd As New OracleCommand(strSQL, cnn)
             For ii As Integer = 0 To objPara.Length - 1 Step 2
                 cmd.Parameters.Add(CStr(objPara(ii)), If(TypeOf objPara(ii + 1) Is String, OracleDbType.Varchar2, OracleDbType.Int64)).Value = objPara(ii + 1)
             Next

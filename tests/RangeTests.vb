@@ -112,4 +112,20 @@ Public Class RangeTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub An_invalid_field_stops_F12_until_it_is_mended()
+        Program.Db()
+        Dim intShown As Integer = 0
+        Program.Run(
+            Sub()
+                Program.OnResult(Sub() intShown += 1)
+                Program.Enter(gFrmプリント範囲.txt日付From, "2026/13/40")
+                Program.Key(12)
+                Assert.Equal(0, intShown)
+                Program.Enter(gFrmプリント範囲.txt日付From, "2026/12/01")
+                Program.Key(12)
+                Assert.Equal(1, intShown)
+            End Sub)
+    End Sub
+
 End Class
