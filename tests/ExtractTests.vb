@@ -132,4 +132,22 @@ Public Class ExtractTests
         Assert.Equal("", gdtbMain.Rows.Cast(Of DataRow)().First(Function(r) CLng(r("KYAKUCD")) = 1002 AndAlso CInt(r("LINE")) = 1)("REC_MARK"))
     End Sub
 
+    <Fact>
+    Public Sub All_customers_keeps_those_without_trade_or_balance()
+        ' 1005 bought and paid before the period: its bill is all 0
+        Program.Db("insert into KMF values (1, 1005, '高橋', 0, 0, 0, 0)",
+                   "insert into URTZT (KAISYA, S_DATE, TENPO, REGNO, DENP, KUBN, DKUBN, KYAKU, URI, NYUKIN) values" &
+                   " (1, 20261101, 1, 1, 600, 1, 1, 1005, 1000, 0), (1, 20261102, 1, 1, 601, 30, 11, 1005, 0, 1000)")
+        Dim strKyaku As New List(Of String)
+        Program.Run(
+            Sub()
+                Program.OnResult(Sub() strKyaku.Add(String.Join(" ", gdtbTotal.Rows.Cast(Of DataRow)().Select(Function(r) r("KYAKUCD").ToString()))))
+                Range("0")
+                Program.Key(12)
+                gFrmプリント範囲.rbn2_2.Checked = True
+                Program.Key(12)
+            End Sub)
+        Assert.Equal({"1001 1002 1003", "1001 1002 1003 1005"}, strKyaku)
+    End Sub
+
 End Class
