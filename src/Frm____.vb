@@ -180,7 +180,7 @@ Public Class Frm売掛請求
     End Sub
 
     '------------------------------------------------------------------------------------------------------------
-    '   Form_Shown
+    '   Form_Shown（表示の度に行う為 Load で受ける。Mono の Shown は最初の表示だけ）
     '------------------------------------------------------------------------------------------------------------
     Private Sub Frm売掛繰越_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
