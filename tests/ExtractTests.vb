@@ -12,6 +12,17 @@ Public Class ExtractTests
         End With
     End Sub
 
+    ''' <summary>F12 for 請求書発行 with 明細プリント over closing day 0.</summary>
+    Private Shared Sub subInvoice_Extract()
+        Program.Run(
+            Sub()
+                gFrmプリント範囲.rbn1_2.Checked = True
+                gFrmプリント範囲.chk2_1.Checked = True
+                Range("0")
+                Program.Key(12)
+            End Sub)
+    End Sub
+
     Private Shared Function fncTotal() As String
         Dim lst As New List(Of String)
         For Each row As DataRow In gdtbTotal.Rows
@@ -98,13 +109,7 @@ Public Class ExtractTests
     <Fact>
     Public Sub Invoice_with_details_reads_slips_lines_tax_marks_and_rates()
         Program.Db()
-        Program.Run(
-            Sub()
-                gFrmプリント範囲.rbn1_2.Checked = True
-                gFrmプリント範囲.chk2_1.Checked = True
-                Range("0")
-                Program.Key(12)
-            End Sub)
+        subInvoice_Extract()
         Dim rows = gdtbMain.Rows.Cast(Of DataRow)().Where(Function(r) CLng(r("KYAKUCD")) = 1001 AndAlso CInt(r("DENP")) = 200).ToList()
         ' line 1 tax-exclusive, line 2 (tax division 1) tax-inclusive with its mark, the slip tax and the slip total
         Assert.Equal({"1 お茶 10000", "2 食品* 11000", "99999998 消費税等 2000", "99999999  22000"},
@@ -118,13 +123,7 @@ Public Class ExtractTests
     <Fact>
     Public Sub Outside_tax_and_one_tax_code_take_their_own_paths()
         Program.Db(Program.Sname(999, 92, 1), "delete from TAXMF where TAXCD = 2", "update URTZT set TAX = 0")
-        Program.Run(
-            Sub()
-                gFrmプリント範囲.rbn1_2.Checked = True
-                gFrmプリント範囲.chk2_1.Checked = True
-                Range("0")
-                Program.Key(12)
-            End Sub)
+        subInvoice_Extract()
         ' the outside tax of each sales slip comes from its DKUBN 0 row
         Assert.Equal({"200 2000", "300 400", "301 -80", "400 300"},
                      gdtbMain.Rows.Cast(Of DataRow)().Where(Function(r) CInt(r("LINE")) = 99999998).Select(Function(r) r("DENP").ToString() & " " & CDec(r("URKEI")).ToString("0")))
