@@ -6,28 +6,13 @@ Imports Npgsql
 Namespace Oracle.DataAccess.Client
 
     Public Enum OracleDbType
-        Int16
         Int32
         Int64
-        [Decimal]
-        [Double]
         Varchar2
-        NVarchar2
-        [Char]
-        [Date]
     End Enum
 
     Public Class OracleConnection
-        Implements IDisposable
-
         Friend mcnn As New NpgsqlConnection()
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal strConnect As String)
-            ConnectionString = strConnect
-        End Sub
 
         Public Property ConnectionString As String
             Get
@@ -55,10 +40,6 @@ Namespace Oracle.DataAccess.Client
         Public Function BeginTransaction() As OracleTransaction
             Return New OracleTransaction(mcnn.BeginTransaction())
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            mcnn.Dispose()
-        End Sub
     End Class
 
     Public Class OracleTransaction
@@ -87,14 +68,10 @@ Namespace Oracle.DataAccess.Client
             Dim objValue As Object = Value
             If objValue IsNot Nothing AndAlso Not IsDBNull(objValue) Then
                 Select Case OracleDbType
-                    Case OracleDbType.Int16, OracleDbType.Int32
+                    Case OracleDbType.Int32
                         objValue = CInt(objValue)
                     Case OracleDbType.Int64
                         objValue = CLng(objValue)
-                    Case OracleDbType.Decimal, OracleDbType.Double
-                        objValue = CDec(objValue)
-                    Case OracleDbType.Date
-                        objValue = CDate(objValue)
                     Case Else
                         objValue = CStr(objValue)
                 End Select
@@ -113,17 +90,9 @@ Namespace Oracle.DataAccess.Client
             MyBase.Add(para)
             Return para
         End Function
-
-        Public Overloads Function Add(ByVal strName As String, ByVal dbType As OracleDbType, ByVal objValue As Object) As OracleParameter
-            Dim para As OracleParameter = Add(strName, dbType)
-            para.Value = objValue
-            Return para
-        End Function
     End Class
 
     Public Class OracleCommand
-        Implements IDisposable
-
         Public CommandText As String
         Public Connection As OracleConnection
         Public BindByName As Boolean
@@ -160,14 +129,9 @@ Namespace Oracle.DataAccess.Client
                 Return cmd.ExecuteScalar()
             End Using
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class OracleDataReader
-        Implements IDisposable
-
         Private mdr As NpgsqlDataReader
 
         Friend Sub New(ByVal dr As NpgsqlDataReader)
@@ -184,12 +148,6 @@ Namespace Oracle.DataAccess.Client
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal strName As String) As Object
-            Get
-                Return mdr(strName)
-            End Get
-        End Property
-
         ' DataTable.Load で読み込む為
         Public ReadOnly Property Reader As IDataReader
             Get
@@ -199,10 +157,6 @@ Namespace Oracle.DataAccess.Client
 
         Public Sub Close()
             mdr.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            mdr.Dispose()
         End Sub
     End Class
 

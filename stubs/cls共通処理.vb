@@ -185,19 +185,16 @@ Namespace cls共通処理
         Inherits clsMaster
 
         Public Class TaxInfo
-            Public TAXCD As Integer
-            Public RATE As Decimal
             Public REC_MARK As String
         End Class
 
         ''' <summary>税コードの日付時点の税情報（無ければ Nothing）</summary>
         Public Function GetTaxInfo(ByVal intTaxCd As Integer, ByVal intDate As Integer) As TaxInfo
-            Dim dtb As DataTable = fncSelect("select TAXCD, RATE, REC_MARK from TAXMF where KAISYA = :KAISYA and TAXCD = :TAXCD" &
+            Dim dtb As DataTable = fncSelect("select REC_MARK from TAXMF where KAISYA = :KAISYA and TAXCD = :TAXCD" &
                                              " and SDATE <= :SDATE order by SDATE desc",
                                              "KAISYA", CInt(mobjcommDB.Xml初期設定.Xml会社), "TAXCD", intTaxCd, "SDATE", intDate)
             If dtb.Rows.Count = 0 Then Return Nothing
-            Return New TaxInfo With {.TAXCD = CInt(dtb.Rows(0)("TAXCD")), .RATE = CDec(dtb.Rows(0)("RATE")),
-                                     .REC_MARK = dtb.Rows(0)("REC_MARK").ToString()}
+            Return New TaxInfo With {.REC_MARK = dtb.Rows(0)("REC_MARK").ToString()}
         End Function
     End Class
 
@@ -224,28 +221,21 @@ Namespace cls共通処理
         Public mint週開始 As Integer
         Public mintStartDate As Integer
         Public mintEndDate As Integer
-        Public mintStart月日付 As Integer
         Public mintEnd月日付 As Integer
-        Public mintStartYM As Integer
-        Public mintEndYM As Integer
 
         Private Shared Function fncDate(ByVal intYMD As Integer) As Date
             Return New Date(intYMD \ 10000, (intYMD \ 100) Mod 100, Math.Max(1, intYMD Mod 100))
         End Function
 
-        ''' <summary>開始・終了日付の月の初日と末日</summary>
+        ''' <summary>終了日付の月の末日（mintEnd月日付）</summary>
         Public Function Fnc日付範囲取得() As Boolean
-            Dim dateS As Date = fncDate(mintStartDate)
             Dim dateE As Date = fncDate(mintEndDate)
-            mintStart月日付 = dateS.Year * 10000 + dateS.Month * 100 + 1
             mintEnd月日付 = dateE.Year * 10000 + dateE.Month * 100 + Date.DaysInMonth(dateE.Year, dateE.Month)
             Return True
         End Function
 
-        ''' <summary>開始・終了日付の年月</summary>
+        ''' <summary>年月範囲（このプログラムが読む値は Fnc日付範囲取得 で決まる）</summary>
         Public Function Fnc年月範囲取得() As Boolean
-            mintStartYM = mintStartDate \ 100
-            mintEndYM = mintEndDate \ 100
             Return True
         End Function
     End Class
