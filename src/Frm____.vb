@@ -135,30 +135,32 @@ Public Class Frm売掛請求
                     Sub請求書_個別処理_Main()
                 Else
                     lngStatus = subPDFFile_Out()
+                    ' 名前が選ばれた時（状態 0）だけ出力する
+                    If lngStatus = 0 Then
+                        Frm_Print = New mFrmRptPrint
+                        gintPrintType = 3
+                        If gFrmプリント範囲.rbn1_1.Checked Then
+                            Frm_Print.Report = New RptH0910MTA_Out
+                            Frm_Print.PintTatePrint = False
+                        Else
+                            Select Case gintReportType
+                                Case 1
+                                    Frm_Print.Report = New RptH0910MTA_S2_Out
+                                Case Else
+                                    Frm_Print.Report = New RptH0910MTA_S_Out
+                            End Select
+                            Frm_Print.PintTatePrint = True
+                        End If
 
-                    Frm_Print = New mFrmRptPrint
-                    gintPrintType = 3
-                    If gFrmプリント範囲.rbn1_1.Checked Then
-                        Frm_Print.Report = New RptH0910MTA_Out
-                        Frm_Print.PintTatePrint = False
-                    Else
-                        Select Case gintReportType
-                            Case 1
-                                Frm_Print.Report = New RptH0910MTA_S2_Out
-                            Case Else
-                                Frm_Print.Report = New RptH0910MTA_S_Out
-                        End Select
-                        Frm_Print.PintTatePrint = True
+                        Frm_Print.ShowDialog()
+
+                        Frm_Print = Nothing
                     End If
-
-                    Frm_Print.ShowDialog()
-
-                    Frm_Print = Nothing
                 End If
 
-                '■終了メッセージ
+                '■終了メッセージ（書き出した時だけ）
                 clsComM = gobjCommDB
-                If clsComM.FncGET_MSG(29, 29) = True Then
+                If lngStatus = 0 AndAlso clsComM.FncGET_MSG(29, 29) = True Then
                     CntFP.mcntFPstrMsg = clsComM.mstrMsg_1
                 End If
                 clsComM = Nothing

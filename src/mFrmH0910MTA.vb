@@ -2788,6 +2788,11 @@ Public Class mFrmH0910MTA
 
                         Call Sub締日処理()
 
+                    ' Leaving the base month sets the date range of that month again.
+                    Case C_年月
+
+                        Call Sub日付設定処理()
+
                 End Select
             End If
 

@@ -153,7 +153,7 @@ Namespace cntFkeyPanel
             BackColor = Color.Gainsboro
             Dim fnt As New Font("IPAGothic", 8.0!)
             For ii As Integer = 1 To 24
-                mbtn(ii) = New Button With {.Font = fnt, .Tag = ii, .TabStop = False, .Visible = False,
+                mbtn(ii) = New cntFkeyButton With {.Font = fnt, .Tag = ii, .TabStop = False, .Visible = False,
                                             .Size = New Size(60, 34), .FlatStyle = FlatStyle.Flat}
                 AddHandler mbtn(ii).Click, AddressOf subBtn_Click
                 Controls.Add(mbtn(ii))
@@ -214,6 +214,14 @@ Namespace cntFkeyPanel
         Private Sub subBtn_Click(ByVal sender As Object, ByVal e As EventArgs)
             cntFkey_Down_Chk(CInt(CType(sender, Button).Tag))
         End Sub
+
+        ''' <summary>キーはフォーカスを取らない（入力中の項目はキーの処理で確定する）</summary>
+        Private Class cntFkeyButton
+            Inherits Button
+            Public Sub New()
+                SetStyle(ControlStyles.Selectable, False)
+            End Sub
+        End Class
     End Class
 
 End Namespace

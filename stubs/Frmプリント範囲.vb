@@ -466,7 +466,8 @@ Namespace cls画面
                     mlblNmFrom(intI).Location = New Point(intX + 142, .mintPosY + 3)
                 End If
                 For Each txt As NnsTextBox.NnsTextBox In {mtxtFrom(intI), mtxtTo(intI)}
-                    If .mintNnsMaxByte > 0 Then txt.NnsMaxByte = .mintNnsMaxByte
+                    ' 日付項目は区切り（/）２つ分を加える
+                    If .mintNnsMaxByte > 0 Then txt.NnsMaxByte = .mintNnsMaxByte + If(.mintNoteFlag = 2, 2, 0)
                     txt.NnsMaxValue = Math.Max(.mlngInitTo, 99999999L)
                     txt.TabStop = (.mintTabStop = 1)
                 Next
@@ -597,30 +598,62 @@ Namespace cls画面
         End Sub
 
         Private Sub subTxt_Leave(ByVal sender As Object, ByVal e As EventArgs)
-            Dim txt As NnsTextBox.NnsTextBox = CType(sender, NnsTextBox.NnsTextBox)
+            subTxt_Finish(CType(sender, NnsTextBox.NnsTextBox))
+        End Sub
+
+        ''' <summary>項目の入力を確定する（日付の区切り・チェック・コピー・名称、誤りが無ければホストへ _Lost）</summary>
+        Private Sub subTxt_Finish(ByVal txt As NnsTextBox.NnsTextBox)
             Dim intI As Integer = CInt(txt.Tag)
-            If fncItem_Err(txt) Then
-                CntFP.mcntFPstrMsg = Trim(mlbl(intI).Text) & " " & gudt項目Data(intI).mstrMemo1
-                CntFP.cntsubFP_Disp(5)
+            If gudt項目Data(intI).mintNoteFlag = 2 AndAlso fncDate_Edit(intI, txt.Text) IsNot Nothing Then
+                txt.Text = fncDate_Edit(intI, txt.Text)
             End If
-            ' 表示中の項目に１つでも誤りがあれば mblnERR_On
+            If fncItem_Err(txt) Then
+                subErr_Disp(intI)
+            ElseIf txt Is mtxtFrom(intI) AndAlso gudt項目Data(intI).mintCopyFlag = 1 AndAlso txt.Modified Then
+                ' コピーフラグ１：入力した From を To へ
+                mtxtTo(intI).Text = txt.Text
+            End If
+            txt.Modified = False
+            subName_Disp(intI)
+            ' 誤りのある間はホストの変換へ渡さない
+            If fncErr_Item() = 0 Then RaiseEvent Frmプリント範囲_Lost(intI)
+        End Sub
+
+        Private Sub subErr_Disp(ByVal intI As Integer)
+            CntFP.mcntFPstrMsg = Trim(mlbl(intI).Text) & " " & gudt項目Data(intI).mstrMemo1
+            CntFP.cntsubFP_Disp(5)
+        End Sub
+
+        ''' <summary>表示中の項目に１つでも誤りがあれば mblnERR_On（最初の誤りの項目番号を返す、無ければ 0）</summary>
+        Private Function fncErr_Item() As Integer
             mblnERR_On = False
             For ii As Integer = 1 To C_項目MAX
                 For Each txtItem As NnsTextBox.NnsTextBox In {mtxtFrom(ii), mtxtTo(ii)}
-                    If txtItem.Visible AndAlso fncItem_Err(txtItem) Then mblnERR_On = True
+                    If txtItem.Visible AndAlso fncItem_Err(txtItem) Then
+                        mblnERR_On = True
+                        Return ii
+                    End If
                 Next
             Next
-            subName_Disp(intI)
-            RaiseEvent Frmプリント範囲_Lost(intI)
-        End Sub
+            Return 0
+        End Function
 
-        ''' <summary>日付項目は日付、その他は範囲内の数値であること</summary>
+        ''' <summary>日付項目は区切り付きの日付、その他は範囲内の数値であること</summary>
         Private Function fncItem_Err(ByVal txt As NnsTextBox.NnsTextBox) As Boolean
             Dim intI As Integer = CInt(txt.Tag)
             If gudt項目Data(intI).mintNoteFlag = 2 Then
-                Return Not IsDate(If(intI = 2, txt.Text & "/01", txt.Text))
+                Dim strDate As String = fncDate_Edit(intI, txt.Text)
+                Return strDate Is Nothing OrElse strDate <> txt.Text
             End If
-            Return Not IsNumeric(txt.Text) OrElse txt.NnsErrValue
+            Return Not IsNumeric(txt.Text) OrElse CDbl(txt.Text) < txt.NnsMinValue OrElse CDbl(txt.Text) > txt.NnsMaxValue
+        End Function
+
+        ''' <summary>日付項目の入力（yyyymm・yyyymmdd、区切り付き）を yyyy/mm・yyyy/mm/dd へ（項目２は年月）。日付でなければ Nothing</summary>
+        Private Shared Function fncDate_Edit(ByVal intI As Integer, ByVal strText As String) As String
+            Dim dte As Date
+            Dim strFmt() As String = If(intI = 2, {"yyyyMM", "yyyy/M"}, {"yyyyMMdd", "yyyy/M/d"})
+            If Not Date.TryParseExact(strText, strFmt, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dte) Then Return Nothing
+            Return Format(dte, If(intI = 2, "yyyy/MM", "yyyy/MM/dd"))
         End Function
 
         Private Sub subCbo_Changed(ByVal sender As Object, ByVal e As EventArgs)
@@ -628,6 +661,7 @@ Namespace cls画面
             If cbo.SelectedItem Is Nothing Then Exit Sub
             Dim txt As NnsTextBox.NnsTextBox = CType(cbo.Tag, NnsTextBox.NnsTextBox)
             txt.Text = Split(CStr(cbo.SelectedItem), " ")(0)
+            txt.Modified = True
             subName_Disp(CInt(txt.Tag))
             txt.Focus()
         End Sub
@@ -686,11 +720,19 @@ Namespace cls画面
 
         Private Sub subFkey_Down(ByVal intKey As Integer)
             If Not Fkey(intKey) Then Exit Sub
+            ' F1 終了・F3 中止はキャンセル。入力中の項目は離れた時と同じように確定してから
+            If intKey = 1 OrElse intKey = 3 Then mblnChk_Cancel = True
+            If TypeOf ActiveControl Is NnsTextBox.NnsTextBox Then subTxt_Finish(CType(ActiveControl, NnsTextBox.NnsTextBox))
             If intKey = C_担当者 Then
                 sub担当者_Input()
+            ElseIf intKey <> 1 AndAlso intKey <> 3 AndAlso fncErr_Item() > 0 Then
+                ' 誤りのある項目が有る間はホストへ渡さない
+                subErr_Disp(fncErr_Item())
             Else
                 RaiseEvent Frmプリント範囲_Out(intKey)
             End If
+            ' 開いた画面から戻ったらキーを受ける
+            If Visible AndAlso ActiveControl IsNot Nothing Then ActiveControl.Focus()
         End Sub
 
         ''' <summary>担当者番号の入力（ヘッダー項目８へ表示）</summary>
@@ -700,7 +742,8 @@ Namespace cls画面
                 frm.lblTitle.Text = "担当者番号を入力してください。"
                 frm.txtPassWord.PasswordChar = Nothing
                 frm.ShowDialog(Me)
-                If frm.DialogResult = DialogResult.OK Then
+                ' 空・数字以外（-1）はそのまま
+                If frm.DialogResult = DialogResult.OK AndAlso frm.mintPassWord >= 0 Then
                     glngIni担当者 = frm.mintPassWord
                     CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
                     CntHP.mcntHP_Disp()

@@ -123,8 +123,10 @@ Namespace cls画面
                 strSelect &= ", sum(T.URI) as UR_MEISAI_URI, sum(T.HENPIN) as UR_MEISAI_HENPIN, sum(T.NYUKIN) as UR_MEISAI_NYUKIN" &
                              ", sum(T.TAX) as UR_MEISAI_TAX, coalesce(max(T.BIKOU), '') as UR_MEISAI_BIKOU, coalesce(max(T.BIKOU1), '') as UR_MEISAI_BIKOU1"
             End If
+            ' 税率ごとの消費税：呼出し側は 対象額 = HENPIN + TAX - HARAI、税額 = SONOTA + HARAI と足すので、
+            ' HENPIN に税込の売上＋返品、HARAI に伝票の税額を返す（URI・HENPIN は税込）
             If gPara取得(59).blnGetFlag Then
-                strSelect &= ", sum(T.HENPIN) as UR_TAX_HENPIN, sum(T.TAX) as UR_TAX_TAX, sum(T.HARAI) as UR_TAX_HARAI, sum(T.SONOTA) as UR_TAX_SONOTA"
+                strSelect &= ", sum(T.URI + T.HENPIN) as UR_TAX_HENPIN, 0 as UR_TAX_TAX, sum(T.TAX) as UR_TAX_HARAI, 0 as UR_TAX_SONOTA"
             End If
             If blnURTZM Then
                 strSelect &= ", max(T.JAN) as UR_URTZM_JAN, max(T.BUMON) as UR_URTZM_BUMON, sum(T.KOSU) as UR_URTZM_KOSU" &

@@ -23,7 +23,7 @@ Public Class ExtractTests
             End Sub)
     End Sub
 
-    Private Shared Function fncTotal() As String
+    Friend Shared Function fncTotal() As String
         Dim lst As New List(Of String)
         For Each row As DataRow In gdtbTotal.Rows
             lst.Add(String.Join(" ", {row("KYAKUCD"), row("ZENZAN"), row("NYU"), row("KURI"), row("URI"), row("ZAN")}.Select(Function(o) CDec(o).ToString("0"))))
@@ -117,7 +117,9 @@ Public Class ExtractTests
         Assert.Equal("※", gdtbMain.Rows.Cast(Of DataRow)().First(Function(r) CLng(r("KYAKUCD")) = 1002 AndAlso CInt(r("LINE")) = 1)("REC_MARK"))
         ' payments are named from the name master
         Assert.Equal("振込", gdtbMain.Rows.Cast(Of DataRow)().First(Function(r) CInt(r("DENP")) = 201)("NYUKINNM"))
-        Assert.Equal({"1001 10", "1002 8", "1003 10"}, gdtbTAXData.Rows.Cast(Of DataRow)().Select(Function(r) r("KYAKU").ToString() & " " & r("TAXRATE").ToString()).OrderBy(Function(x) x))
+        ' per rate: the amount without tax and the tax
+        Assert.Equal({"1001 10 20000 2000", "1002 8 4000 320", "1003 10 3000 300"},
+                     gdtbTAXData.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray)).OrderBy(Function(x) x))
     End Sub
 
     <Fact>

@@ -97,10 +97,11 @@ Public Class OutputTests
     End Sub
 
     <Fact>
-    Public Sub F8_writes_the_list_as_CSV_and_remembers_the_folder()
+    Public Sub F8_writes_the_list_as_CSV_and_remembers_the_folder_and_a_cancelled_F7_leaves_it()
         Program.Db()
         subDir()
         Dim strMsg As New List(Of String)
+        Dim strTitle As String = ""
         Program.Run(
             Sub()
                 Program.OnResult(
@@ -110,12 +111,16 @@ Public Class OutputTests
                             subKey(8)
                             strMsg.Add(gFrmプリント範囲.CntFP.mcntFPstrMsg)
                         Next
+                        strTitle = Program.SaveTitle
+                        Program.SaveAs = Nothing
+                        subKey(7)
+                        strMsg.Add(gFrmプリント範囲.CntFP.mcntFPstrMsg)
                     End Sub)
                 ExtractTests.Range("0")
                 Program.Key(12)
             End Sub)
-        Assert.Equal({"書き出しを中止しました。", "ファイルの拡張子が正しくありません。", "ＣＳＶ書き出しが終了しました。"}, strMsg)
-        Assert.Equal("売掛請求処理ＣＳＶ書出し", Program.SaveTitle)
+        Assert.Equal({"書き出しを中止しました。", "ファイルの拡張子が正しくありません。", "ＣＳＶ書き出しが終了しました。", "書き出しを中止しました。"}, strMsg)
+        Assert.Equal("売掛請求処理ＣＳＶ書出し", strTitle)
         Dim strLines() As String = IO.File.ReadAllLines(C_DIR & "/list.csv", Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Equal("売掛請求処理(H0910MTA)", strLines(0))
         Assert.Equal("店舗,店舗名称,得意先,得意先名称,前回請求額,ご入金額,繰越金額,お買上金額,今回請求額", strLines(1))

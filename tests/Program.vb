@@ -97,6 +97,25 @@ Public Class Program
         gFrmプリント範囲.SelectNextControl(txt, True, True, True, True)
     End Sub
 
+    ''' <summary>Types into a field on the real keyboard (xdotool), then presses the key given ("F12", "BackSpace"), or leaves it.</summary>
+    Public Shared Sub Type(ByVal txt As TextBox, ByVal strText As String, Optional ByVal strKey As String = "")
+        txt.Focus()
+        txt.SelectAll()
+        Dim p As Point = txt.FindForm().PointToScreen(New Point(500, 300))
+        For Each strArgs As String In {String.Format("mousemove {0} {1}", p.X, p.Y), If(strText = "", "", "type --delay 20 " & strText), If(strKey = "", "", "key " & strKey)}
+            If strArgs = "" Then Continue For
+            Using prc As Process = Process.Start("xdotool", strArgs)
+                prc.WaitForExit()
+            End Using
+        Next
+        ' the form takes the keys
+        For ii As Integer = 1 To 25
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+        If strKey = "" Then gFrmプリント範囲.SelectNextControl(txt, True, True, True, True)
+    End Sub
+
     ''' <summary>Reads a settings row into the database (name master, company 1).</summary>
     Public Shared Function Sname(ByVal intMain As Integer, ByVal lngSub As Long, ByVal decValue As Decimal) As String
         Return String.Format("insert into SNAME (KAISYA, MAIN, SUB, VALUE1) values (1, {0}, {1}, {2})", intMain, lngSub, decValue)

@@ -50,10 +50,10 @@ Public Class RangeTests
                     .txtレポートFrom.Text = "0"
                     Program.Enter(.txt日付To, .txt日付To.Text)
                     Assert.True(.txt日付From.Visible)
-                    ' a cancel skips one leave
+                    ' F3 中止 finishes the date field as a cancel: no closing-day processing, once
                     .txtレポートFrom.Text = "10"
-                    .mblnChk_Cancel = True
-                    Program.Enter(.txt日付To, "2026/02/28")
+                    .txt日付To.Focus()
+                    Program.Key(3)
                     Assert.Equal("2026/02/28", .txt日付To.Text)
                     Assert.False(.mblnChk_Cancel)
                 End With
@@ -102,14 +102,53 @@ Public Class RangeTests
         Program.Run(
             Sub()
                 With gFrmプリント範囲
-                    Program.Enter(.txt店舗From, "2")
+                    Program.Type(.txt店舗From, "2")
                     Assert.Equal("駅前店", .lbl店舗NmFrom.Text)
+                    ' CopyFlag 1: From left is copied into To
+                    Assert.Equal("2", .txt店舗To.Text)
                     Program.Key(3)
                     Assert.Equal("1", .txt店舗From.Text)
                     Assert.Equal("1", .txt店舗To.Text)
                     Assert.Equal("本店", .lbl店舗NmFrom.Text)
                 End With
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Store_mode_3_extracts_the_store_typed()
+        Program.Db(Program.Sname(999, 251, 3))
+        Program.Run(
+            Sub()
+                Program.Type(gFrmプリント範囲.txt店舗From, "2")
+                ExtractTests.Range("0")
+                Program.Key(12)
+                Assert.Equal("1003 0 0 0 3300 3300", ExtractTests.fncTotal())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Typed_base_month_and_dates_set_the_period_also_with_F12_at_once()
+        Program.Db()
+        Dim lst As New List(Of String)
+        Program.Run(
+            Sub()
+                Program.OnResult(Sub() lst.Add(gFrm売掛繰越.txt基準日To.Text & " " & ExtractTests.fncTotal()))
+                With gFrmプリント範囲
+                    ' leaving 基準年月 sets the month's dates
+                    Program.Type(.txt年月From, "202611")
+                    Assert.Equal("2026/11 2026/11/01 2026/11/30", .txt年月From.Text & " " & .txt日付From.Text & " " & .txt日付To.Text)
+                    Program.Key(12)
+                    ' dates typed as yyyymmdd or with slashes
+                    Program.Type(.txt日付From, "20261201")
+                    Assert.Equal("2026/12/01", .txt日付From.Text)
+                    Program.Type(.txt日付To, "2026/12/09", "F12")
+                    ' closing day 20, then the base month typed and F12 at once
+                    Program.Type(.txtレポートFrom, "20")
+                    Program.Type(.txt年月From, "2026/12", "F12")
+                End With
+            End Sub)
+        Assert.Equal({"2026/11/30 1001 0 5000 -5000 11000 6000", "2026/12/09 1001 6000 0 6000 22000 28000, 1003 0 0 0 3300 3300",
+                      "2026/12/20 1001 11000 11000 0 22000 22000"}, lst)
     End Sub
 
     <Fact>
@@ -125,6 +164,19 @@ Public Class RangeTests
                 Program.Enter(gFrmプリント範囲.txt日付From, "2026/12/01")
                 Program.Key(12)
                 Assert.Equal(1, intShown)
+                ' letters or nothing in 得意先, F12 by key or by click: its message, and the options still work
+                With gFrmプリント範囲
+                    .chk1_1.Checked = True
+                    Program.Type(.txt得意先From, "abc", "F12")
+                    Program.Type(.txt得意先From, "", "BackSpace")
+                    Program.Key(12)
+                    Assert.Equal(1, intShown)
+                    Assert.StartsWith("得意先*: 得意先を設定してください。", .CntFP.mcntFPstrMsg)
+                    .chk1_1.Checked = False
+                    Assert.Equal("0", .txt得意先From.Text)
+                    Program.Key(12)
+                    Assert.Equal(2, intShown)
+                End With
             End Sub)
     End Sub
 

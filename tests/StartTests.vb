@@ -35,9 +35,13 @@ Public Class ExitTests
     <Fact>
     Public Sub Operator_typed_on_Shift_F1_is_shown_and_saved_by_F1()
         Program.Db()
-        Program.TypeNumber = "42"
+        Program.TypeNumber = ""
         Program.Run(
             Sub()
+                ' nothing typed leaves the operator as it was
+                Program.Key(13)
+                Assert.Equal("00001", gFrmプリント範囲.CntHP.mcntHP_NAME(8))
+                Program.TypeNumber = "42"
                 Program.Key(13)
                 Assert.Equal("00042", gFrmプリント範囲.CntHP.mcntHP_NAME(8))
             End Sub)
