@@ -61,15 +61,15 @@ Namespace NnsTextBox
             MyBase.OnKeyPress(e)
         End Sub
 
-        ' 離れる時に数値の範囲をチェックする（範囲外は NnsErrValue = True）
-        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+        ' 値が変わる度に数値の範囲をチェックする（範囲外は NnsErrValue = True）。離れる時も、キーで確定する時も最新
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             If NnsExitCheck AndAlso IsNumeric(Replace(Text, "/", "")) Then
-                Dim decValue As Decimal = CDec(Replace(Text, "/", ""))
-                NnsErrValue = (decValue < NnsMinValue OrElse decValue > NnsMaxValue)
+                Dim dblValue As Double = CDbl(Replace(Text, "/", ""))
+                NnsErrValue = (dblValue < NnsMinValue OrElse dblValue > NnsMaxValue)
             Else
                 NnsErrValue = False
             End If
-            MyBase.OnLeave(e)
+            MyBase.OnTextChanged(e)
         End Sub
     End Class
 

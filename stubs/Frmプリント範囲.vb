@@ -604,9 +604,8 @@ Namespace cls画面
         ''' <summary>項目の入力を確定する（日付の区切り・チェック・コピー・名称、誤りが無ければホストへ _Lost）</summary>
         Private Sub subTxt_Finish(ByVal txt As NnsTextBox.NnsTextBox)
             Dim intI As Integer = CInt(txt.Tag)
-            If gudt項目Data(intI).mintNoteFlag = 2 AndAlso fncDate_Edit(intI, txt.Text) IsNot Nothing Then
-                txt.Text = fncDate_Edit(intI, txt.Text)
-            End If
+            Dim strDate As String = fncDate_Edit(intI, txt.Text)
+            If gudt項目Data(intI).mintNoteFlag = 2 AndAlso strDate IsNot Nothing Then txt.Text = strDate
             If fncItem_Err(txt) Then
                 subErr_Disp(intI)
             ElseIf txt Is mtxtFrom(intI) AndAlso gudt項目Data(intI).mintCopyFlag = 1 AndAlso txt.Modified Then
@@ -645,7 +644,7 @@ Namespace cls画面
                 Dim strDate As String = fncDate_Edit(intI, txt.Text)
                 Return strDate Is Nothing OrElse strDate <> txt.Text
             End If
-            Return Not IsNumeric(txt.Text) OrElse CDbl(txt.Text) < txt.NnsMinValue OrElse CDbl(txt.Text) > txt.NnsMaxValue
+            Return Not IsNumeric(txt.Text) OrElse txt.NnsErrValue
         End Function
 
         ''' <summary>日付項目の入力（yyyymm・yyyymmdd、区切り付き）を yyyy/mm・yyyy/mm/dd へ（項目２は年月）。日付でなければ Nothing</summary>
@@ -723,11 +722,12 @@ Namespace cls画面
             ' F1 終了・F3 中止はキャンセル。入力中の項目は離れた時と同じように確定してから
             If intKey = 1 OrElse intKey = 3 Then mblnChk_Cancel = True
             If TypeOf ActiveControl Is NnsTextBox.NnsTextBox Then subTxt_Finish(CType(ActiveControl, NnsTextBox.NnsTextBox))
+            Dim intErr As Integer = If(intKey = 1 OrElse intKey = 3, 0, fncErr_Item())
             If intKey = C_担当者 Then
                 sub担当者_Input()
-            ElseIf intKey <> 1 AndAlso intKey <> 3 AndAlso fncErr_Item() > 0 Then
+            ElseIf intErr > 0 Then
                 ' 誤りのある項目が有る間はホストへ渡さない
-                subErr_Disp(fncErr_Item())
+                subErr_Disp(intErr)
             Else
                 RaiseEvent Frmプリント範囲_Out(intKey)
             End If
