@@ -73,6 +73,7 @@ Public Class Frm売掛請求
 
                 Frm_Print.ShowDialog()
 
+                Frm_Print.Dispose()
                 Frm_Print = Nothing
 
             Case 6  '印刷
@@ -104,6 +105,7 @@ Public Class Frm売掛請求
 
                 Frm_Print.ShowDialog()
 
+                Frm_Print.Dispose()
                 Frm_Print = Nothing
 
                 '■終了メッセージ
@@ -154,6 +156,7 @@ Public Class Frm売掛請求
 
                         Frm_Print.ShowDialog()
 
+                        Frm_Print.Dispose()
                         Frm_Print = Nothing
                     End If
                 End If
@@ -523,6 +526,7 @@ Public Class Frm売掛請求
         FrmRp_Print = New mFrmRptPrint
 
         Call Sub請求書_個別処理_Go(FrmRp_Print)
+        FrmRp_Print.Dispose()
         FrmRp_Print = Nothing
 
         gdtbMain.Clear()

@@ -2199,11 +2199,13 @@ Public Class mFrmH0910MTA
             gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
         End Try
 
-        ' Closed on both success and failure. dr stays Nothing when ExecuteReader was not reached.
+        ' Closed on both success and failure, and the command released. dr stays Nothing when
+        ' ExecuteReader was not reached.
         If dr IsNot Nothing Then
             dr.Close()
 
         End If
+        cmd.Dispose()
 
         Return blnFind
 
@@ -3024,7 +3026,7 @@ Public Class mFrmH0910MTA
         With gFrmプリント範囲
 
             intYM = Replace(.txt年月From.Text, "/", "")
-            intDD = .txtレポートFrom.Text
+            intDD = Val(.txtレポートFrom.Text)
             If intDD = 0 Then
                 .txt年月To.Text = .txt年月From.Text
                 .txt日付From.Visible = True
@@ -3235,8 +3237,8 @@ Public Class mFrmH0910MTA
 
 
         'V8.00.1  "00-基準日付(設定しないと？？に)" 機能
-        If gFrmプリント範囲.txtレポートFrom.Text = 0 Then
-            ' Closing day 0 means a free date range (gblnFree).
+        If Val(gFrmプリント範囲.txtレポートFrom.Text) = 0 Then
+            ' Closing day 0 (or blank) means a free date range (gblnFree).
             gblnFree = True
         Else
             gblnFree = False
@@ -3345,7 +3347,7 @@ Public Class mFrmH0910MTA
         Dim wrow As DataRow
 
         'V8.00.1  "00-基準日付" の場合は基準日付範囲、それ以外は締日で範囲を決める
-        intRep = gFrmプリント範囲.txtレポートFrom.Text
+        intRep = Val(gFrmプリント範囲.txtレポートFrom.Text)
         ' Dates are typed as yyyy/mm/dd; removing the slashes gives yyyymmdd integers.
         intFrom = Replace(gFrmプリント範囲.txt日付From.Text, "/", "")
         intTo = Replace(gFrmプリント範囲.txt日付To.Text, "/", "")

@@ -637,9 +637,10 @@ Namespace cls画面
             Return 0
         End Function
 
-        ''' <summary>日付項目は区切り付きの日付、その他は範囲内の数値であること</summary>
+        ''' <summary>日付項目は区切り付きの日付、その他は範囲内の数値であること（名称に * の無い項目は空でもよい）</summary>
         Private Function fncItem_Err(ByVal txt As NnsTextBox.NnsTextBox) As Boolean
             Dim intI As Integer = CInt(txt.Tag)
+            If txt.Text = "" AndAlso Not gudt項目Data(intI).mstrName.Contains("*") Then Return False
             If gudt項目Data(intI).mintNoteFlag = 2 Then
                 Dim strDate As String = fncDate_Edit(intI, txt.Text)
                 Return strDate Is Nothing OrElse strDate <> txt.Text

@@ -97,6 +97,7 @@ Namespace Oracle.DataAccess.Client
         Public Connection As OracleConnection
         Public BindByName As Boolean
         Public ReadOnly Parameters As New OracleParameterCollection()
+        Private mcmd As NpgsqlCommand
 
         Public Sub New()
         End Sub
@@ -115,8 +116,14 @@ Namespace Oracle.DataAccess.Client
         End Function
 
         Public Function ExecuteReader() As OracleDataReader
-            Return New OracleDataReader(fncCommand().ExecuteReader())
+            mcmd = fncCommand()
+            Return New OracleDataReader(mcmd.ExecuteReader())
         End Function
+
+        ' 読み込みに使ったコマンドを解放する
+        Public Sub Dispose()
+            If mcmd IsNot Nothing Then mcmd.Dispose()
+        End Sub
 
         Public Function ExecuteNonQuery() As Integer
             Using cmd As NpgsqlCommand = fncCommand()

@@ -32,7 +32,7 @@ Public Class ExtractTests
     End Function
 
     <Fact>
-    Public Sub Two_extractions_show_the_bills_and_the_range_of_each()
+    Public Sub Extractions_show_the_bills_and_the_range_of_each()
         Program.Db()
         Dim strTitle As New List(Of String)
         Dim blnF8 As New List(Of Boolean)
@@ -49,13 +49,18 @@ Public Class ExtractTests
                 Program.Key(12)
                 ' 前回 = balance before the period, 繰越 = 前回 − 入金, 今回 = 前回 + お買上 − 入金
                 Assert.Equal("1001 6000 6000 0 22000 22000, 1002 0 0 0 4320 4320, 1003 0 0 0 3300 3300", fncTotal())
+                ' 対象締日 left empty is the base date range, as 0
+                gFrmプリント範囲.txtレポートFrom.Text = ""
+                Program.Enter(gFrmプリント範囲.txt年月From, "2026/12")
+                Program.Key(12)
+                Assert.Equal("1001 6000 6000 0 22000 22000, 1002 0 0 0 4320 4320, 1003 0 0 0 3300 3300", fncTotal())
                 gFrmプリント範囲.rbn1_2.Checked = True
                 gFrmプリント範囲.chk2_1.Checked = True
                 Program.Key(12)
                 Assert.Equal("1001 6000 6000 0 22000 22000, 1002 0 0 0 4320 4320, 1003 0 0 0 3300 3300", fncTotal())
             End Sub)
-        Assert.Equal({"売掛請求一覧表", "売掛請求書発行"}, strTitle)
-        Assert.Equal({True, False}, blnF8)
+        Assert.Equal({"売掛請求一覧表", "売掛請求一覧表", "売掛請求書発行"}, strTitle)
+        Assert.Equal({True, True, False}, blnF8)
     End Sub
 
     <Fact>
