@@ -400,7 +400,7 @@ Public Class mFrmH0910MTA
         Dim ii As Integer
 
         ip_intDD = Format(Now, "dd")
-        If ip_intDD > C_レポートT Then
+        If ip_intDD > 28 Then
             ip_intDD = 99
         End If
 
@@ -587,9 +587,8 @@ Public Class mFrmH0910MTA
             .CntFP.mcntFPcolFColor(C_F設定) = System.Drawing.Color.Black
 
 
-            ' Copies the enable flag of keys 1 to 24 into Fkey; C_クラスT (24) serves only as the
-            ' upper bound here.
-            For ii = 1 To C_クラスT
+            ' Copies the enable flag of keys 1 to 24 into Fkey.
+            For ii = 1 To 24
                 .Fkey(ii) = .CntFP.mcntFPintF_FUNC(ii)
             Next
 
@@ -1008,20 +1007,19 @@ Public Class mFrmH0910MTA
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
-        ' From here the C_ field constants serve only as plain indexes 18 to 30.
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(C_商品T)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(C_得意先F)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(C_得意先T)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(C_担当者F)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(C_担当者T)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(C_クラスF)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(C_クラスT)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(C_委託F)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(C_委託T)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(C_レポートF)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(C_レポートT)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(C_レジF)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(C_レジT)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(21)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(22)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(23)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(30)
 
 
 
@@ -1051,19 +1049,19 @@ Public Class mFrmH0910MTA
             .mblnchkNm3Flag = strData(15)
             .mintchkNm3_X = strData(16)
             .mintchkNm3_Y = strData(17)
-            .mstrchkNm3 = strData(C_商品T)
-            .mblnchkNm4Flag = strData(C_得意先F)
-            .mintchkNm4_X = strData(C_得意先T)
-            .mintchkNm4_Y = strData(C_担当者F)
-            .mstrchkNm4 = strData(C_担当者T)
-            .mblnchkNm5Flag = strData(C_クラスF)
-            .mintchkNm5_X = strData(C_クラスT)
-            .mintchkNm5_Y = strData(C_委託F)
-            .mstrchkNm5 = strData(C_委託T)
-            .mblnchkNm6Flag = strData(C_レポートF)
-            .mintchkNm6_X = strData(C_レポートT)
-            .mintchkNm6_Y = strData(C_レジF)
-            .mstrchkNm6 = strData(C_レジT)
+            .mstrchkNm3 = strData(18)
+            .mblnchkNm4Flag = strData(19)
+            .mintchkNm4_X = strData(20)
+            .mintchkNm4_Y = strData(21)
+            .mstrchkNm4 = strData(22)
+            .mblnchkNm5Flag = strData(23)
+            .mintchkNm5_X = strData(24)
+            .mintchkNm5_Y = strData(25)
+            .mstrchkNm5 = strData(26)
+            .mblnchkNm6Flag = strData(27)
+            .mintchkNm6_X = strData(28)
+            .mintchkNm6_Y = strData(29)
+            .mstrchkNm6 = strData(30)
 
             ' Flag value 2 pre-checks the option; any number of checkboxes in the group can start
             ' checked.
@@ -1076,13 +1074,13 @@ Public Class mFrmH0910MTA
             If CInt(strData(15)) = 2 Then
                 .mblnchkNm3_Chk = True
             End If
-            If CInt(strData(C_得意先F)) = 2 Then
+            If CInt(strData(19)) = 2 Then
                 .mblnchkNm4_Chk = True
             End If
-            If CInt(strData(C_クラスF)) = 2 Then
+            If CInt(strData(23)) = 2 Then
                 .mblnchkNm5_Chk = True
             End If
-            If CInt(strData(C_レポートF)) = 2 Then
+            If CInt(strData(27)) = 2 Then
                 .mblnchkNm6_Chk = True
             End If
 
@@ -1111,19 +1109,19 @@ Public Class mFrmH0910MTA
             .mblnchkNm3Flag = strData(15)
             .mintchkNm3_X = strData(16)
             .mintchkNm3_Y = strData(17)
-            .mstrchkNm3 = strData(C_商品T)
-            .mblnchkNm4Flag = strData(C_得意先F)
-            .mintchkNm4_X = strData(C_得意先T)
-            .mintchkNm4_Y = strData(C_担当者F)
-            .mstrchkNm4 = strData(C_担当者T)
-            .mblnchkNm5Flag = strData(C_クラスF)
-            .mintchkNm5_X = strData(C_クラスT)
-            .mintchkNm5_Y = strData(C_委託F)
-            .mstrchkNm5 = strData(C_委託T)
-            .mblnchkNm6Flag = strData(C_レポートF)
-            .mintchkNm6_X = strData(C_レポートT)
-            .mintchkNm6_Y = strData(C_レジF)
-            .mstrchkNm6 = strData(C_レジT)
+            .mstrchkNm3 = strData(18)
+            .mblnchkNm4Flag = strData(19)
+            .mintchkNm4_X = strData(20)
+            .mintchkNm4_Y = strData(21)
+            .mstrchkNm4 = strData(22)
+            .mblnchkNm5Flag = strData(23)
+            .mintchkNm5_X = strData(24)
+            .mintchkNm5_Y = strData(25)
+            .mstrchkNm5 = strData(26)
+            .mblnchkNm6Flag = strData(27)
+            .mintchkNm6_X = strData(28)
+            .mintchkNm6_Y = strData(29)
+            .mstrchkNm6 = strData(30)
 
             ' For radio groups only the first option flagged 2 is pre-checked, so at most one
             ' starts selected.
@@ -1133,11 +1131,11 @@ Public Class mFrmH0910MTA
                 .mblnchkNm2_Chk = True
             ElseIf CInt(strData(15)) = 2 Then
                 .mblnchkNm3_Chk = True
-            ElseIf CInt(strData(C_得意先F)) = 2 Then
+            ElseIf CInt(strData(19)) = 2 Then
                 .mblnchkNm4_Chk = True
-            ElseIf CInt(strData(C_クラスF)) = 2 Then
+            ElseIf CInt(strData(23)) = 2 Then
                 .mblnchkNm5_Chk = True
-            ElseIf CInt(strData(C_レポートF)) = 2 Then
+            ElseIf CInt(strData(27)) = 2 Then
                 .mblnchkNm6_Chk = True
             End If
         End With
@@ -1168,7 +1166,7 @@ Public Class mFrmH0910MTA
             .mintNnsMaxByte = strData(15)
             .mintCopyFlag = strData(16)
             .mstrMemo1 = strData(17)
-            .mstrMemo2 = strData(C_商品T)
+            .mstrMemo2 = strData(18)
 
         End With
 
@@ -2270,14 +2268,14 @@ Public Class mFrmH0910MTA
             .gPara基本(4).intGroup = 0
 
             ' 集計欄設定
-            .gPara取得(C_RBN3_1).blnGetFlag = True
-            .gPara取得(C_RBN3_1).intTotal41 = 1      ' C_集計_仕入 = 1 仕入金額 + 返品金額
+            .gPara取得(51).blnGetFlag = True
+            .gPara取得(51).intTotal41 = 1      ' C_集計_仕入 = 1 仕入金額 + 返品金額
 
-            .gPara取得(C_RBN3_2).blnGetFlag = True
-            .gPara取得(C_RBN3_2).intTotal41 = 1      ' C_集計_売上   売上金額 + 返品金額
+            .gPara取得(52).blnGetFlag = True
+            .gPara取得(52).intTotal41 = 1      ' C_集計_売上   売上金額 + 返品金額
 
             ' 消費税計算対応
-            .gPara取得(C_RBN2_1).blnGetFlag = True
+            .gPara取得(41).blnGetFlag = True
 
             ' 単品前残
             .gPara明細(1).blnGetFlag = True
@@ -2730,11 +2728,9 @@ Public Class mFrmH0910MTA
             '伝票・日付に対する店舗
             '***************************************************************
             .lbl店舗１.Left = .txt店舗１From.Left
-            ' C_レジT (30) and C_委託F (25) serve here only as pixel offsets for the transfer-store
-            ' labels.
-            .lbl店舗１.Top = .txt店舗１From.Top - C_レジT
+            .lbl店舗１.Top = .txt店舗１From.Top - 30
 
-            .lbl店舗１NmFrom.Top = .txt店舗１From.Top + C_委託F
+            .lbl店舗１NmFrom.Top = .txt店舗１From.Top + 25
 
             .txt店舗１From.Text = Format(gintIni店舗, "0")
             .lbl店舗１NmFrom.Text = gFnc店舗名称取得(gintIni店舗)
