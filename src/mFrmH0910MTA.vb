@@ -396,13 +396,7 @@ Public Class mFrmH0910MTA
     Private Sub FrmH0910MTA_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
 
         '画面定義
-        Dim ip_intDD As Integer
         Dim ii As Integer
-
-        ip_intDD = Format(Now, "dd")
-        If ip_intDD > 28 Then
-            ip_intDD = 99
-        End If
 
         ' ウインドウ表示時はファンクションキー情報をファンクションキーコントロールへ設定してさらに表示
         With gFrm売掛繰越
