@@ -19,13 +19,13 @@ Public Class Frm売掛請求
     '------------------------------------------------------------------------------------------------------------
     '   キー操作(ファンクションキーのみ)
     '------------------------------------------------------------------------------------------------------------
-    Private Sub mFrmH0910MTA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Frm売掛請求_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.F1 Or e.KeyCode = Keys.F5 Or e.KeyCode = Keys.F6 Or e.KeyCode = Keys.F7 Or e.KeyCode = Keys.F8 Then
-            ' Keys.F1 is 112, so subtracting 111 gives the function number used by the Select in
-            ' CntFP_cntFkey_Down. For example, F5 (116) gives 5, which is preview. F1 and F5 to F8
-            ' are forwarded from the keyboard.
-            CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
+            ' F1 to F12 are consecutive key codes, so this gives the function number used by the
+            ' Select in CntFP_cntFkey_Down, F5 giving 5 (preview). F1 and F5 to F8 are forwarded
+            ' from the keyboard.
+            CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
         End If
 
     End Sub
