@@ -827,126 +827,126 @@ Public Class mFrmH0910MTA
 
         gudt項目Data(0).mintHome = 14
 
-        Dim WORK_V10() As String
+        Dim strData() As String
 
         'Title部
-        WORK_V10 = Split(mXml画面定義.Xmlタイトル, ",")
-        Call sub各項目定義変換処理(WORK_V10, 0)
+        strData = Split(mXml画面定義.Xmlタイトル, ",")
+        Call sub各項目定義変換処理(strData, 0)
 
 
         '店舗
-        WORK_V10 = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(WORK_V10, 1)
+        strData = Split(mXml画面定義.Xml店舗, ",")
+        Call sub各項目定義変換処理(strData, 1)
 
         '年月
-        WORK_V10 = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(WORK_V10, 2)
+        strData = Split(mXml画面定義.Xml年月, ",")
+        Call sub各項目定義変換処理(strData, 2)
 
         '日付
-        WORK_V10 = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(WORK_V10, 3)
+        strData = Split(mXml画面定義.Xml日付, ",")
+        Call sub各項目定義変換処理(strData, 3)
 
         '大分類
-        WORK_V10 = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(WORK_V10, 4)
+        strData = Split(mXml画面定義.Xml大分類, ",")
+        Call sub各項目定義変換処理(strData, 4)
 
         '分類
-        WORK_V10 = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(WORK_V10, 5)
+        strData = Split(mXml画面定義.Xml分類, ",")
+        Call sub各項目定義変換処理(strData, 5)
 
         '部門
-        WORK_V10 = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(WORK_V10, 6)
+        strData = Split(mXml画面定義.Xml部門, ",")
+        Call sub各項目定義変換処理(strData, 6)
 
         '得意先
-        WORK_V10 = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(WORK_V10, 10)
+        strData = Split(mXml画面定義.Xml得意先, ",")
+        Call sub各項目定義変換処理(strData, 10)
 
         'メーカー
-        WORK_V10 = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(WORK_V10, 8)
+        strData = Split(mXml画面定義.Xmlメーカー, ",")
+        Call sub各項目定義変換処理(strData, 8)
 
 
         '商品
-        WORK_V10 = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(WORK_V10, 9)
+        strData = Split(mXml画面定義.Xml商品, ",")
+        Call sub各項目定義変換処理(strData, 9)
 
 
         '得意先
-        WORK_V10 = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(WORK_V10, 10)
+        strData = Split(mXml画面定義.Xml得意先, ",")
+        Call sub各項目定義変換処理(strData, 10)
 
         '担当者
-        WORK_V10 = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(WORK_V10, 11)
+        strData = Split(mXml画面定義.Xml担当者, ",")
+        Call sub各項目定義変換処理(strData, 11)
 
         'クラス
-        WORK_V10 = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(WORK_V10, 12)
+        strData = Split(mXml画面定義.Xmlクラス, ",")
+        Call sub各項目定義変換処理(strData, 12)
 
         '委託
-        WORK_V10 = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(WORK_V10, 13)
+        strData = Split(mXml画面定義.Xml委託, ",")
+        Call sub各項目定義変換処理(strData, 13)
 
         '締日
-        WORK_V10 = Split(mXml画面定義.Xmlレポート, ",")
-        Call sub各項目定義変換処理(WORK_V10, 14)
+        strData = Split(mXml画面定義.Xmlレポート, ",")
+        Call sub各項目定義変換処理(strData, 14)
 
         '#レジ番号＃
-        WORK_V10 = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(WORK_V10, 15)
+        strData = Split(mXml画面定義.Xmlレジ, ",")
+        Call sub各項目定義変換処理(strData, 15)
 
 
         '店舗1
         If mXml画面定義.Xml店舗1 <> Nothing Then
             ' Files without this element leave it Nothing, and slot C_店舗1 is not parsed; the same
             ' holds for Xmlチェック3 below.
-            WORK_V10 = Split(mXml画面定義.Xml店舗1, ",")
-            Call sub各項目定義変換処理(WORK_V10, C_店舗1)
+            strData = Split(mXml画面定義.Xml店舗1, ",")
+            Call sub各項目定義変換処理(strData, C_店舗1)
         End If
 
 
         'チェックボックス設定
-        WORK_V10 = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(WORK_V10, C_チェック1)
+        strData = Split(mXml画面定義.Xmlチェック1, ",")
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
 
-        WORK_V10 = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(WORK_V10, C_チェック2)
+        strData = Split(mXml画面定義.Xmlチェック2, ",")
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
 
         If mXml画面定義.Xmlチェック3 <> Nothing Then
-            WORK_V10 = Split(mXml画面定義.Xmlチェック3, ",")
-            Call subチェックボックス定義変換処理(WORK_V10, C_チェック3)
+            strData = Split(mXml画面定義.Xmlチェック3, ",")
+            Call subチェックボックス定義変換処理(strData, C_チェック3)
         End If
 
         'ラジオボックス設定
-        WORK_V10 = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(WORK_V10, C_ラジオ1)
+        strData = Split(mXml画面定義.Xmlラジオ1, ",")
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
 
-        WORK_V10 = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(WORK_V10, C_ラジオ2)
+        strData = Split(mXml画面定義.Xmlラジオ2, ",")
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
 
-        WORK_V10 = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(WORK_V10, C_ラジオ3)
+        strData = Split(mXml画面定義.Xmlラジオ3, ",")
+        Call subラジオボックス定義変換処理(strData, C_ラジオ3)
 
         '帳票ヘッダー項目設定
-        WORK_V10 = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(WORK_V10, C_ヘッダー1)
+        strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
-        WORK_V10 = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(WORK_V10, C_ヘッダー2)
+        strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
-        WORK_V10 = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(WORK_V10, C_ヘッダー3)
+        strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
-        WORK_V10 = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(WORK_V10, C_ヘッダー4)
+        strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
 
 
         'プリンター
         gstrPrinterNm = mXml画面定義.Xmlプリンター
 
-        WORK_V10 = Split(mstrCommand, ",")
-        Call subＣｏｍｍａｎｄ項目定義変換処理(WORK_V10)
+        strData = Split(mstrCommand, ",")
+        Call subＣｏｍｍａｎｄ項目定義変換処理(strData)
 
 
     End Sub
